@@ -1,3 +1,4 @@
+Imports Convert = System.Convert
 Imports System.Text
 Imports System.Linq
 Imports System.Text.Encoding
@@ -926,14 +927,14 @@ Public Class Form1
             ReDim mjChar(MJGJS_2.Count - 1)
 
             Dim N As Integer = 0
-            For Each MJIVS In MJGJS_2
-                mjID(N) = MJIVS.dicID
-                mjUnicode(N) = MJIVS.dicUnicode
-                mjMJ(N) = MJIVS.dicMJ
-                mjKoseki(N) = MJIVS.dicKoseki
-                mjJuuki(N) = MJIVS.dicJuuki
-                mjUCS(N) = MJIVS.dicUCS
-                mjIVS(N) = MJIVS.dicIVS
+            For Each MJGJ_1 In MJGJS_2
+                mjID(N) = MJGJ_1.dicID
+                mjUnicode(N) = MJGJ_1.dicUnicode
+                mjMJ(N) = MJGJ_1.dicMJ
+                mjKoseki(N) = MJGJ_1.dicKoseki
+                mjJuuki(N) = MJGJ_1.dicJuuki
+                mjUCS(N) = MJGJ_1.dicUCS
+                mjIVS(N) = MJGJ_1.dicIVS
                 Dim strChar As String = ""
                 ' The UCS string is preferred. The character is built from the IVS only when the
                 ' record has no UCS.
