@@ -2,21 +2,6 @@
 Partial Class Form_Version
     Inherits System.Windows.Forms.Form
 
-    'Form は、Dispose をオーバーライドしてコンポーネントの一覧をクリーンアップします。
-    <System.Diagnostics.DebuggerNonUserCode()> _
-    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
-        Try
-            If disposing AndAlso components IsNot Nothing Then
-                components.Dispose()
-            End If
-        Finally
-            MyBase.Dispose(disposing)
-        End Try
-    End Sub
-
-    'Windows フォーム デザイナで必要です。
-    Private components As System.ComponentModel.IContainer
-
     'メモ: 以下のプロシージャは Windows フォーム デザイナで必要です。
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()

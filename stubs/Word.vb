@@ -75,11 +75,9 @@ Namespace Microsoft.Office.Interop.Word
         ''' <summary>Writes the window's current text back to the file as UTF-8.</summary>
         Public Sub Save()
             File.WriteAllText(FileName, App.Box.Text)
-            Saved = True
         End Sub
 
         Public Sub Close(Optional SaveChanges As Boolean = False)
-            If SaveChanges Then Save()
             App.Documents.Open_Docs.Remove(Me)
         End Sub
     End Class
