@@ -307,11 +307,15 @@ Public Class Form1
     End Sub
 
     Private Sub BT_WordClose_Click(sender As Object, e As EventArgs) Handles BT_WordClose.Click
+        ' Asked before the Try, so that [キャンセル] returns without the Finally closing Word.
+        Dim answer As DialogResult = DialogResult.None
+        If wdDoc IsNot Nothing Then answer = MessageBox.Show("保存しますか？", "保存の確認(上書き保存)", MessageBoxButtons.YesNoCancel)
+        If answer = DialogResult.Cancel Then Return
         Try
 
             '2025.2.16追加
             If wdDoc IsNot Nothing Then
-                Select Case MessageBox.Show("保存しますか？", "保存の確認(上書き保存)", MessageBoxButtons.YesNoCancel)
+                Select Case answer
                     Case DialogResult.Yes    ' [はい]が選択された時
                         wdDoc.Save()
                         ' Marking the document as saved keeps Close from asking again.
@@ -321,8 +325,6 @@ Public Class Form1
                     Case DialogResult.No     ' [いいえ]が選択された時
                         wdDoc.Close(False)
                         wdApp.Quit()
-                    Case DialogResult.Cancel ' [キャンセル]が選択された時
-                        Return
                 End Select
                 ' Setting both references to Nothing after release keeps the Finally block from
                 ' closing or releasing them again.
@@ -1040,6 +1042,7 @@ Public Class Form1
                         AddHandler LA(N - 1).MouseDown, AddressOf LA_MouseDown
                     Else
                         LB(N - 1) = New Label With {
+                                           .Name = "Label" & (N - 1).ToString,
                                            .Text = " " & mjMJ(N - 1) & vbCrLf & " " & mjUCS(N - 1) & vbCrLf & " " & mjIVS(N - 1),
                                            .Font = New Font(strFontName, 13.2, FontStyle.Regular),
                                            .TextAlign = ContentAlignment.MiddleLeft,

@@ -71,17 +71,18 @@ Public Class Form1Tests
         End Using
     End Sub
 
-    <Fact>
-    Public Sub RightClickCopy_PutsTheVariantOnTheClipboardAndLeavesWordAsItIs()
+    ''' <summary>Both cells of a row carry the menu: the glyph and its info label (MJ number, UCS, IVS).</summary>
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    Public Sub RightClickCopy_PutsThatRowsVariantOnTheClipboardAndLeavesWordAsItIs(column As Integer)
         Using ui As New Ui()
             ui.Open(Doc)
             ui.Search(4)
-            Ui.Press(ui.Glyphs(2), MouseButtons.Right)
-            Ui.ContextMenuOn(ui.Glyphs(2))
-            ui.Form.TSM_CharacterCopy.PerformClick()
-            ui.Form.ContextMenuStrip1.Close()
+            ui.Copy(ui.Glyphs(0))
+            ui.Copy(ui.Form.TableLayoutPanel1.GetControlFromPosition(column, 2))
             Assert.Equal("葛" & E0102, Clipboard.GetText())
-            Assert.Equal({"コピーしました。"}, ui.Messages)
+            Assert.Equal({"コピーしました。", "コピーしました。"}, ui.Messages)
             Assert.Equal(Doc, ui.WordText)
         End Using
     End Sub
@@ -101,6 +102,24 @@ Public Class Form1Tests
             Assert.Equal(savedText, File.ReadAllText(path))
             Assert.Null(ui.WordText)
             Assert.Equal({True, False, False, True}, {f.BT_WordOpen.Enabled, f.BT_WordIVSSearch.Enabled, f.BT_WordClose.Enabled, f.BT_End.Enabled})
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Close_Cancel_LeavesWordTheUnsavedEditAndTheButtonsAsTheyWere()
+        Using ui As New Ui()
+            Dim path = ui.Open(Doc)
+            ui.Search(4)
+            Ui.Press(ui.Glyphs(0), MouseButtons.Left)
+            ui.Answers.Enqueue("Cancel")
+            ui.Form.BT_WordClose.PerformClick()
+            Dim f = ui.Form
+            Assert.Equal("A葛B", ui.WordText)
+            Assert.Equal(Doc, File.ReadAllText(path))
+            Assert.Equal({False, True, True, False}, {f.BT_WordOpen.Enabled, f.BT_WordIVSSearch.Enabled, f.BT_WordClose.Enabled, f.BT_End.Enabled})
+            ui.Search(2)
+            Assert.Equal("845B", f.TB_Unicode.Text)
+            Assert.Equal({"保存しますか？"}, ui.Messages)
         End Using
     End Sub
 

@@ -66,7 +66,7 @@ Friend NotInheritable Class Ui
     ''' <summary>The glyph of each listed row, in row order.</summary>
     Public ReadOnly Property Glyphs As Label()
         Get
-            Return Form.TableLayoutPanel1.Controls.OfType(Of Label).Where(Function(l) l.Name.StartsWith("Label")).ToArray()
+            Return Form.TableLayoutPanel1.Controls.OfType(Of Label).Where(Function(l) Form.TableLayoutPanel1.GetColumn(l) = 0).ToArray()
         End Get
     End Property
 
@@ -75,14 +75,18 @@ Friend NotInheritable Class Ui
         control.GetType().GetMethod(method, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(control, {e})
     End Sub
 
-    Public Shared Sub Press(glyph As Label, button As MouseButtons)
+    Public Shared Sub Press(glyph As Control, button As MouseButtons)
         Raise(glyph, "OnMouseDown", New MouseEventArgs(button, 1, 5, 5, 0))
     End Sub
 
-    ''' <summary>Sends the context-menu message that a right click gives, so the menu opens on the label.</summary>
-    Public Shared Sub ContextMenuOn(glyph As Label)
-        Dim contextMenu = Message.Create(glyph.Handle, &H7B, glyph.Handle, New IntPtr(-1))
-        GetType(Control).GetMethod("WndProc", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(glyph, {contextMenu})
+    ''' <summary>Right-clicks the label as a user does (the press, then the context-menu message that
+    ''' a right click gives, so the menu opens on the label) and chooses コピー (文字).</summary>
+    Public Sub Copy(label As Control)
+        Press(label, MouseButtons.Right)
+        Dim contextMenu = Message.Create(label.Handle, &H7B, label.Handle, New IntPtr(-1))
+        GetType(Control).GetMethod("WndProc", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(label, {contextMenu})
+        Form.TSM_CharacterCopy.PerformClick()
+        Form.ContextMenuStrip1.Close()
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
