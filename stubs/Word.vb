@@ -16,10 +16,7 @@ Namespace Microsoft.Office.Interop.Word
         End Sub
 
         ''' <summary>True shows the window to the right of the program's first form.</summary>
-        Public Property Visible As Boolean
-            Get
-                Return Window.Visible
-            End Get
+        Public WriteOnly Property Visible As Boolean
             Set(value As Boolean)
                 If value AndAlso System.Windows.Forms.Application.OpenForms.Count > 0 Then
                     Dim owner As Form = System.Windows.Forms.Application.OpenForms(0)
