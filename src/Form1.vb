@@ -171,7 +171,7 @@ Public Class Form1
                 Else
                     intKaku = SubString(11)
                 End If
-                arrayBushuKakuYomi(index) = New BushuKakuYomi(SubString(0), SubString(1), SubString(2), SubString(3), strYomi, "_" & SubString(11) & "_", "_" & strBushu & "_", intKaku)
+                arrayBushuKakuYomi(index) = New BushuKakuYomi(SubString(0), SubString(1), SubString(2), SubString(3), "_" & strBushu & "_", "_" & SubString(11) & "_", strYomi, intKaku)
                 count_N += 1
                 index += 1
             Next
@@ -202,7 +202,7 @@ Public Class Form1
                 Else
                     intKaku = SubString(11)
                 End If
-                arrayBushuKakuYomi(index) = New BushuKakuYomi(SubString(0), SubString(1), SubString(2), SubString(3), strYomi, "_" & SubString(11) & "_", "_" & strBushu & "_", intKaku)
+                arrayBushuKakuYomi(index) = New BushuKakuYomi(SubString(0), SubString(1), SubString(2), SubString(3), "_" & strBushu & "_", "_" & SubString(11) & "_", strYomi, intKaku)
                 intTemp += 1
                 index += 1
             Next
@@ -231,7 +231,7 @@ Public Class Form1
                 Else
                     intKaku = SubString(11)
                 End If
-                arrayBushuKakuYomi(index) = New BushuKakuYomi(SubString(0), SubString(1), SubString(2), SubString(3), strYomi, "_" & SubString(11) & "_", "_" & strBushu & "_", intKaku)
+                arrayBushuKakuYomi(index) = New BushuKakuYomi(SubString(0), SubString(1), SubString(2), SubString(3), "_" & strBushu & "_", "_" & SubString(11) & "_", strYomi, intKaku)
                 intTemp += 1
                 index += 1
             Next
@@ -260,7 +260,7 @@ Public Class Form1
                 Else
                     intKaku = SubString(11)
                 End If
-                arrayBushuKakuYomi(index) = New BushuKakuYomi(SubString(0), SubString(1), SubString(2), SubString(3), strYomi, "_" & SubString(11) & "_", "_" & strBushu & "_", intKaku)
+                arrayBushuKakuYomi(index) = New BushuKakuYomi(SubString(0), SubString(1), SubString(2), SubString(3), "_" & strBushu & "_", "_" & SubString(11) & "_", strYomi, intKaku)
                 intTemp += 1
                 index += 1
             Next
@@ -299,6 +299,12 @@ Public Class Form1
             Catch ex As Exception
                 '例外が発生した時の処理
                 MessageBox.Show(ex.Message)
+                ' Word started but the document did not open: quit it, so that a retry holds only one instance.
+                If wdDoc Is Nothing AndAlso wdApp IsNot Nothing Then
+                    wdApp.Quit()
+                    Runtime.InteropServices.Marshal.ReleaseComObject(wdApp)
+                    wdApp = Nothing
+                End If
             End Try
 
         Else
@@ -504,6 +510,8 @@ Public Class Form1
             ' At position 0 nothing precedes the cursor, and Start - 1 would be negative.
             If intStart = 0 Then
                 MessageBox.Show("カーソルは文字の右側に置きます。", "カーソル位置")
+                blError = True
+                TB_Unicode.Text = ""
                 Exit Sub
             End If
 
@@ -607,6 +615,11 @@ Public Class Form1
 
             If strVS = "00000_00000" Then
                 MessageBox.Show("IVSが重なっているため修正が必要です。", "Word文書の修正")
+                blError = True
+                TB_Unicode.Text = ""
+                ' Leaves Word's cursor where it was.
+                arrayStart(0) = intStart
+                arrayEnd(0) = intStart
             Else
                 '2023.12.12
                 Dim strCharacter As String = UCSToString6(strVS)
@@ -996,10 +1009,9 @@ Public Class Form1
             '既存の行を削除(再スタート)
             TableLayoutPanel1.Controls.Clear()
             TableLayoutPanel1.SuspendLayout()
-            ' LA and LB have 20 slots, indexes 0 to 19. A rowCount above 20 throws inside the loop
-            ' and ends in the Catch, keeping the rows added so far.
-            ReDim LA(19)
-            ReDim LB(19)
+            ' LA and LB get one slot per row, indexes 0 to rowCount - 1.
+            ReDim LA(rowCount - 1)
+            ReDim LB(rowCount - 1)
             For N As Integer = 1 To rowCount
                 'TableLayoutPanel1に行スタイルを追加
                 TableLayoutPanel1.RowStyles.Add(New RowStyle(SizeType.Absolute, 112)) '行を追加

@@ -48,6 +48,24 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
+    Public Sub Search_ListsEveryVariantWhenThereAreMoreThanTwenty()
+        Dim table = MJ602_N.TextData
+        ' 21 records of 一 (U+4E00) with the selectors U+E0100 to U+E0114.
+        MJ602_N.TextData = String.Join("/", Enumerable.Range(0, 21).Select(Function(i) $"{i},MJ{i},,4E00_{Hex(&HE0100 + i)},,,,,,,,,"))
+        Try
+            Using ui As New Ui()
+                ui.Open("一" & E0100)
+                ui.Search(3)
+                Assert.Equal(21, ui.Glyphs.Length)
+                Assert.Equal("一" & ChrW(&HDB40) & ChrW(&HDD14), ui.Glyphs.Last().Text)
+                Assert.Empty(ui.Messages)
+            End Using
+        Finally
+            MJ602_N.TextData = table
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub LeftButtonOnGlyph_ReplacesTheCharacterInWordAndMovesTheHighlight()
         Using ui As New Ui()
             ui.Open(Doc)
