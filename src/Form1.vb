@@ -299,7 +299,7 @@ Public Class Form1
             Catch ex As Exception
                 '例外が発生した時の処理
                 MessageBox.Show(ex.Message)
-                ' Word started but the document did not open: quit it, so that a retry holds only one instance.
+                ' Word started but the document did not open: quit it, so a retry holds one instance.
                 If wdDoc Is Nothing AndAlso wdApp IsNot Nothing Then
                     wdApp.Quit()
                     Runtime.InteropServices.Marshal.ReleaseComObject(wdApp)
