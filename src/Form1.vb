@@ -286,7 +286,7 @@ Public Class Form1
                 wdApp = New Word.Application
                 wdApp.Visible = True
                 'Word文書
-                wdDoc = wdApp.Documents.Open(Convert.ToString(ofd.FileName))
+                wdDoc = wdApp.Documents.Open(ofd.FileName)
                 BT_WordIVSSearch.BackColor = Color.BlanchedAlmond
                 BT_WordOpen.Enabled = False
                 BT_WordIVSSearch.Enabled = True
@@ -727,7 +727,7 @@ Public Class Form1
             Dim byteData As Byte()
             Dim strTemp As String = ""
             '文字を分割
-            Dim CharUCS As String() = teUCS.Split(Convert.ToChar("_"))
+            Dim CharUCS As String() = teUCS.Split("_"c)
             ' Each "_"-separated code is decoded and appended, so 845B_E0100 yields the base
             ' followed by its selector as one string.
             For i As Integer = 0 To CharUCS.Length - 1
@@ -761,13 +761,13 @@ Public Class Form1
                     ' 845B gives the bytes 5B, 84.
                     ReturnByte = New Byte() {Convert.ToByte(intLow), Convert.ToByte(intHigh)}
                 Case 5
-                    Dim Code20bit As Integer = Convert.ToInt32(65536)
-                    Dim Code1bit As Integer = Convert.ToInt32(1024)
+                    Dim Code20bit As Integer = 65536
+                    Dim Code1bit As Integer = 1024
                     ' Splits a supplementary code point into a surrogate pair, with each unit
                     ' little-endian. For example, 242A9 - 10000 = 82601 gives n1 = 80 and n2 =
                     ' 681, which yields D850 DEA9 and the bytes 50, D8, A9, DE.
                     Dim n1 As Integer = Convert.ToInt32(Math.Floor((intCharCode - Code20bit) / Code1bit))
-                    Dim n2 As Integer = Convert.ToInt32((intCharCode - Code20bit) Mod Code1bit)
+                    Dim n2 As Integer = (intCharCode - Code20bit) Mod Code1bit
                     Dim s0 As String = Convert.ToString((n1 + 55296), 16).ToUpper()
                     Dim s1 As String = Convert.ToString((n2 + 56320), 16).ToUpper()
                     Dim n21 As Integer = (n1 + 55296) \ 256
@@ -777,10 +777,10 @@ Public Class Form1
                     ReturnByte = New Byte() {Convert.ToByte(n22), Convert.ToByte(n21), Convert.ToByte(n32), Convert.ToByte(n31)}
                 ' Six-digit codes take the same surrogate path as five-digit ones.
                 Case 6
-                    Dim Code20bit As Integer = Convert.ToInt32(65536)
-                    Dim Code1bit As Integer = Convert.ToInt32(1024)
+                    Dim Code20bit As Integer = 65536
+                    Dim Code1bit As Integer = 1024
                     Dim n1 As Integer = Convert.ToInt32(Math.Floor((intCharCode - Code20bit) / Code1bit))
-                    Dim n2 As Integer = Convert.ToInt32((intCharCode - Code20bit) Mod Code1bit)
+                    Dim n2 As Integer = (intCharCode - Code20bit) Mod Code1bit
                     Dim s0 As String = Convert.ToString((n1 + 55296), 16).ToUpper()
                     Dim s1 As String = Convert.ToString((n2 + 56320), 16).ToUpper()
                     Dim n21 As Integer = (n1 + 55296) \ 256
@@ -960,7 +960,7 @@ Public Class Form1
                         Dim strTemp As String = ""
                         Dim byteData As Byte()
                         Dim enc As Encoding = Unicode '2020/12/18 変更(一度に六文字)
-                        Dim CharUnicode As String() = mjIVS(N).Split(Convert.ToChar("_"))
+                        Dim CharUnicode As String() = mjIVS(N).Split("_"c)
                         For i As Integer = 0 To CharUnicode.Length - 1
                             byteData = UnicodeByteData(CharUnicode(i))
                             strTemp &= enc.GetString(byteData)
@@ -989,7 +989,7 @@ Public Class Form1
             Dim byteData As Byte()
             Dim UCStoChar As String = ""
             ' Codes here are separated by spaces, unlike the "_" used by UCSToString6.
-            strTemp = strUCS.Split(Convert.ToChar(" "))
+            strTemp = strUCS.Split(" "c)
             For i As Integer = 0 To strTemp.Length - 1
                 byteData = UnicodeByteData(strTemp(i))
                 UCStoChar &= utf16.GetString(byteData)
