@@ -152,7 +152,6 @@ Public Class Form1
             ' grow both arrays with Preserve.
             ReDim arrayMJGJ(arrayTemp.Length - 1)
             ReDim arrayBushuKakuYomi(arrayTemp.Length - 1)
-            Dim count_N As Integer = 0
             For i As Integer = 0 To arrayTemp.Length - 1
                 Dim SubString As String() = arrayTemp(i).Split(","c)
                 ' dicUnicode joins field 2 and field 3 as field2_:U+field3. Lookups expect field 2
@@ -172,7 +171,6 @@ Public Class Form1
                     intKaku = SubString(11)
                 End If
                 arrayBushuKakuYomi(index) = New BushuKakuYomi(SubString(0), SubString(1), SubString(2), SubString(3), "_" & strBushu & "_", "_" & SubString(11) & "_", strYomi, intKaku)
-                count_N += 1
                 index += 1
             Next
         Catch ex As Exception
@@ -181,7 +179,6 @@ Public Class Form1
     End Sub
     Private Sub KanaSplit_N()
         Try
-            Dim intTemp As Integer
             Dim arrayTemp As String() = MJIH_N.TextData.Replace(vbCr, "").Split("/"c)
             ' Grows both arrays by the record count of this source. For example, 100 loaded
             ' records and 20 new ones give UBound 99 + 1 + 20 - 1 = 119, which is 120 slots.
@@ -189,7 +186,6 @@ Public Class Form1
             ReDim Preserve arrayBushuKakuYomi(UBound(arrayBushuKakuYomi) + 1 + arrayTemp.Length - 1)
             Dim strYomi As String
             Dim strBushu As String
-            intTemp = 0
             For i As Integer = 0 To arrayTemp.Length - 1
                 Dim SubString As String() = arrayTemp(i).Split(","c)
                 arrayMJGJ(index) = New MJGJ(SubString(0), SubString(1), SubString(2) & "_:U+" & SubString(3), SubString(2), SubString(3), SubString(4), SubString(5))
@@ -203,7 +199,6 @@ Public Class Form1
                     intKaku = SubString(11)
                 End If
                 arrayBushuKakuYomi(index) = New BushuKakuYomi(SubString(0), SubString(1), SubString(2), SubString(3), "_" & strBushu & "_", "_" & SubString(11) & "_", strYomi, intKaku)
-                intTemp += 1
                 index += 1
             Next
         Catch ex As Exception
@@ -212,13 +207,11 @@ Public Class Form1
     End Sub
     Private Sub DakutenSplit_N()
         Try
-            Dim intTemp As Integer
             Dim arrayTemp As String() = DAKUTEN_N.TextData.Replace(vbCr, "").Split("/"c)
             ReDim Preserve arrayMJGJ(UBound(arrayMJGJ) + 1 + arrayTemp.Length - 1)
             ReDim Preserve arrayBushuKakuYomi(UBound(arrayBushuKakuYomi) + 1 + arrayTemp.Length - 1)
             Dim strYomi As String
             Dim strBushu As String
-            intTemp = 0
             For i As Integer = 0 To arrayTemp.Length - 1
                 Dim SubString As String() = arrayTemp(i).Split(","c)
                 arrayMJGJ(index) = New MJGJ(SubString(0), SubString(1), SubString(2) & "_:U+" & SubString(3), SubString(2), SubString(3), SubString(4), SubString(5))
@@ -232,7 +225,6 @@ Public Class Form1
                     intKaku = SubString(11)
                 End If
                 arrayBushuKakuYomi(index) = New BushuKakuYomi(SubString(0), SubString(1), SubString(2), SubString(3), "_" & strBushu & "_", "_" & SubString(11) & "_", strYomi, intKaku)
-                intTemp += 1
                 index += 1
             Next
         Catch ex As Exception
@@ -241,13 +233,11 @@ Public Class Form1
     End Sub
     Private Sub GJSplit_N()
         Try
-            Dim intTemp As Integer
             Dim arrayTemp As String() = DWPI_N.TextData.Replace(vbCr, "").Split("/"c)
             ReDim Preserve arrayMJGJ(UBound(arrayMJGJ) + 1 + arrayTemp.Length - 1)
             ReDim Preserve arrayBushuKakuYomi(UBound(arrayBushuKakuYomi) + 1 + arrayTemp.Length - 1)
             Dim strYomi As String
             Dim strBushu As String
-            intTemp = 0
             For i As Integer = 0 To arrayTemp.Length - 1
                 Dim SubString As String() = arrayTemp(i).Split(","c)
                 arrayMJGJ(index) = New MJGJ(SubString(0), SubString(1), SubString(2) & "_:U+" & SubString(3), SubString(2), SubString(3), SubString(4), SubString(5))
@@ -261,7 +251,6 @@ Public Class Form1
                     intKaku = SubString(11)
                 End If
                 arrayBushuKakuYomi(index) = New BushuKakuYomi(SubString(0), SubString(1), SubString(2), SubString(3), "_" & strBushu & "_", "_" & SubString(11) & "_", strYomi, intKaku)
-                intTemp += 1
                 index += 1
             Next
         Catch ex As Exception
@@ -433,8 +422,6 @@ Public Class Form1
             '検索ボタン
             Dim wdSelect As Word.Selection = wdApp.Selection
 
-            Dim intStart As Integer = wdSelect.Start
-            Dim intEnd As Integer = wdSelect.End
             ' Collapses any selection to the cursor, so that in Word_SelectionStart_Unicode End
             ' equals Start and every offset there counts back from the cursor.
             wdSelect.End = wdSelect.Start
@@ -722,7 +709,6 @@ Public Class Form1
 
     Private Function UCSToString6(teUCS As String) As String
         Try
-            Dim strReturn As String = ""
             Dim enc As Encoding = Unicode '2020/12/18 変更(一度に六文字)
             Dim byteData As Byte()
             Dim strTemp As String = ""
@@ -738,8 +724,7 @@ Public Class Form1
                 byteData = UnicodeByteData("3013") '＊その他の文字
                 strTemp = enc.GetString(byteData)
             End If
-            strReturn = strTemp
-            Return strReturn
+            Return strTemp
 
         Catch ex As Exception
             Return ""
@@ -768,8 +753,6 @@ Public Class Form1
                     ' 681, which yields D850 DEA9 and the bytes 50, D8, A9, DE.
                     Dim n1 As Integer = Convert.ToInt32(Math.Floor((intCharCode - Code20bit) / Code1bit))
                     Dim n2 As Integer = (intCharCode - Code20bit) Mod Code1bit
-                    Dim s0 As String = Convert.ToString((n1 + 55296), 16).ToUpper()
-                    Dim s1 As String = Convert.ToString((n2 + 56320), 16).ToUpper()
                     Dim n21 As Integer = (n1 + 55296) \ 256
                     Dim n22 As Integer = (n1 + 55296) Mod 256
                     Dim n31 As Integer = (n2 + 56320) \ 256
@@ -781,8 +764,6 @@ Public Class Form1
                     Dim Code1bit As Integer = 1024
                     Dim n1 As Integer = Convert.ToInt32(Math.Floor((intCharCode - Code20bit) / Code1bit))
                     Dim n2 As Integer = (intCharCode - Code20bit) Mod Code1bit
-                    Dim s0 As String = Convert.ToString((n1 + 55296), 16).ToUpper()
-                    Dim s1 As String = Convert.ToString((n2 + 56320), 16).ToUpper()
                     Dim n21 As Integer = (n1 + 55296) \ 256
                     Dim n22 As Integer = (n1 + 55296) Mod 256
                     Dim n31 As Integer = (n2 + 56320) \ 256
@@ -823,10 +804,9 @@ Public Class Form1
     Private Function IVSToMJGJNumberSearch(strIVS As String) As String
         Try
             Dim MJGJs = From i In arrayMJGJ Where i.dicIVS = strIVS
-            Dim MJGJS_2 = From i In MJGJs Select i
             Dim MJNum As String = ""
             ' If several records match, the last one wins. No match gives MJ999999.
-            For Each MjNum_1 In MJGJS_2
+            For Each MjNum_1 In MJGJs
                 MJNum = MjNum_1.dicMJ
             Next
             If MJNum = "" Then
@@ -840,9 +820,8 @@ Public Class Form1
     Private Function UCSToMJGJNumberSearch(strUCS As String) As String
         Try
             Dim MJGJs = From i In arrayMJGJ Where i.dicUCS = strUCS
-            Dim MJGJS_2 = From i In MJGJs Select i
             Dim MJNum As String = ""
-            For Each MjNum_1 In MJGJS_2
+            For Each MjNum_1 In MJGJs
                 MJNum = MjNum_1.dicMJ
             Next
             If MJNum = "" Then
@@ -928,21 +907,20 @@ Public Class Form1
             ' example, U+2000_ does not match U+2000B_. VB Like treats "*" as a wildcard and "_"
             ' as a plain character.
             Dim MJGJs = From i In arrayMJGJ Where i.dicUnicode Like "*" + strUnicode + "*" Order By i.dicIVS
-            Dim MJGJS_2 = From i In MJGJs Select i
             ' The query is deferred, so each Count and the For Each below run it again over
             ' arrayMJGJ. Order By keeps the order the same for every run. With no match the arrays
             ' are empty and N ends at 0.
-            ReDim mjID(MJGJS_2.Count - 1)
-            ReDim mjUnicode(MJGJS_2.Count - 1)
-            ReDim mjMJ(MJGJS_2.Count - 1)
-            ReDim mjKoseki(MJGJS_2.Count - 1)
-            ReDim mjJuuki(MJGJS_2.Count - 1)
-            ReDim mjUCS(MJGJS_2.Count - 1)
-            ReDim mjIVS(MJGJS_2.Count - 1)
-            ReDim mjChar(MJGJS_2.Count - 1)
+            ReDim mjID(MJGJs.Count - 1)
+            ReDim mjUnicode(MJGJs.Count - 1)
+            ReDim mjMJ(MJGJs.Count - 1)
+            ReDim mjKoseki(MJGJs.Count - 1)
+            ReDim mjJuuki(MJGJs.Count - 1)
+            ReDim mjUCS(MJGJs.Count - 1)
+            ReDim mjIVS(MJGJs.Count - 1)
+            ReDim mjChar(MJGJs.Count - 1)
 
             Dim N As Integer = 0
-            For Each MJGJ_1 In MJGJS_2
+            For Each MJGJ_1 In MJGJs
                 mjID(N) = MJGJ_1.dicID
                 mjUnicode(N) = MJGJ_1.dicUnicode
                 mjMJ(N) = MJGJ_1.dicMJ
@@ -1117,7 +1095,6 @@ Public Class Form1
 
             Dim wdSelect As Word.Selection = wdApp.Selection
             Dim intStart As Integer = wdSelect.Start
-            Dim intEnd As Integer = wdSelect.End
 
             ' Collapses the Word selection to its start.
             wdSelect.Start = intStart
