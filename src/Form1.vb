@@ -53,7 +53,7 @@ Public Class Form1
     Private LB() As Label
     Dim LA_T As Label
     Dim LA_L As Label
-    Private blDobuleClick As Boolean = False
+    Private blDoubleClick As Boolean = False
 
     Private intCharStart As Integer = 0
 
@@ -339,21 +339,21 @@ Public Class Form1
             MessageBox.Show(ex.Message)
         Finally
 
-            ' 2. 必ず Word を閉じる
+            ' 必ず Word を閉じる
             If wdDoc IsNot Nothing Then
                 wdDoc.Close(False)   ' 変更を保存せず閉じる
                 Runtime.InteropServices.Marshal.ReleaseComObject(wdDoc)
                 wdDoc = Nothing
             End If
 
-            ' 3. Word アプリケーションを終了
+            ' Word アプリケーションを終了
             If wdApp IsNot Nothing Then
                 wdApp.Quit()
                 Runtime.InteropServices.Marshal.ReleaseComObject(wdApp)
                 wdApp = Nothing
             End If
 
-            ' 4. GC によるゾンビプロセスの抑止
+            ' GC によるゾンビプロセスの抑止
             GC.Collect()
             ' Selection objects fetched in the handlers are never released explicitly. Collecting
             ' here frees their wrappers so Word can exit.
@@ -1101,7 +1101,7 @@ Public Class Form1
             wdSelect.End = intStart '選択解除
 
             intCharStart = intStart
-            blDobuleClick = True
+            blDoubleClick = True
             wdApp.Activate()
 
         Catch ex As Exception
