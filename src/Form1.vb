@@ -121,7 +121,7 @@ Public Class Form1
             TableLayoutPanel1.ColumnStyles.Clear()
             '列スタイルをColumnCountプロパティの数だけ追加する
             Dim i As Integer
-            For i = 1 To 2
+            For i = 1 To TableLayoutPanel1.ColumnCount
                 If i = 1 Then
                     TableLayoutPanel1.ColumnStyles.Add(New ColumnStyle(SizeType.Absolute, 132))
                 Else
